@@ -225,8 +225,8 @@ Public Class RptMT0709A_Out
                     ' Slot 0 is the lookup key: company, store and JAN. CType throws if TENPO or
                     ' JAN is DBNull.
                     .mintKAISYA = gintIni会社
-                    .mintTENPO = CType(!TENPO, Integer)
-                    .mlngCD = CType(!JAN, Long)
+                    .mintTENPO = CType(dtrwTable!TENPO, Integer)
+                    .mlngCD = CType(dtrwTable!JAN, Long)
 
                 End With
                 blnIsRows = gobjSyohn.fnc商品_get()
