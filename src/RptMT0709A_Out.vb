@@ -823,7 +823,7 @@ Public Class RptMT0709A_Out
                         End If
                         '2013.11.11  メーカー選択項目追加 start ++++++++++++++++++++++++
                         '自由選択の時
-                        If (.gudt項目Data(intI).mintFlag = 10) Or (.gudt項目Data(intI).mintFlag = 10) Then
+                        If (.gudt項目Data(intI).mintFlag = 10) Or (.gudt項目Data(intI).mintFlag = 11) Then
                             intJ = intJ + 1
                             dtrwTable = dtbTitle.NewRow()
                             dtrwTable("POSY") = .gudt項目Data(intI).mintPosY

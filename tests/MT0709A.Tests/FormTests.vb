@@ -31,11 +31,15 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub 条件を入れなければ条件欄は出ない()
+    Public Sub 条件を入れなければ条件欄は出ず自由選択なら自由選択と出る()
         Dim hed = fncSections(fncPrint(), "GrpHTENPO")(0).Controls
 
         Assert.False(hed.ContainsKey("lbl1"))
         Assert.Equal("小計  棚番", hed("lbl12"))
+
+        '店舗が自由選択（11）なら「自由選択」の行が出る
+        hed = fncSections(fncPrint(Sub(frm) frm.gudt項目Data(1).mintFlag = 11), "GrpHTENPO")(0).Controls
+        Assert.Equal({"店舗", "自由選択"}, {hed("lbl1"), hed("lbl1From")})
     End Sub
 
 End Class
