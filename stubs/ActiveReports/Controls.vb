@@ -3,7 +3,6 @@
 ''' <summary>集計の累計範囲</summary>
 Public Enum SummaryRunning
     None
-    Group
     All
 End Enum
 
