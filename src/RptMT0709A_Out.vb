@@ -26,7 +26,7 @@ Public Class RptMT0709A_Out
     ''' Runs once before the first FetchData. It sets the layout switches, fills the condition
     ''' heading, registers the unbound fields and stamps the page header values.
     ''' </summary>
-    Private Sub RptMT0707A_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub RptMT0709A_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
 
         'ページ数項目の集計方法を変更する
         If gintIniTotalPage = 1 Then
@@ -156,7 +156,7 @@ Public Class RptMT0709A_Out
     ''' Supplies one row of gDBTableM per call, in table order, until mintI reaches the row count
     ''' captured in the constructor.
     ''' </summary>
-    Private Sub RptMT0707A_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptMT0709A_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
 
         Dim dtrwTable As DataRow
         Dim blnIsRows As Boolean
