@@ -14,7 +14,7 @@ Public Class RptMT0709A_Out
     Dim mintGyo As Integer
 
     Dim mintDataMax As Integer     'データ件数用変数
-    Dim mintDitailMax As Integer   '明細数
+    Dim mintDetailMax As Integer   '明細数
     Dim mintMaxPage As Integer
     Dim mintPage As Integer
     Dim mbln1LinePrint As Boolean
@@ -148,7 +148,7 @@ Public Class RptMT0709A_Out
         End If
 
         'バー設定
-        gcntFP.mcntFPintPbar(0) = mintDitailMax
+        gcntFP.mcntFPintPbar(0) = mintDetailMax
 
     End Sub
 
@@ -164,7 +164,7 @@ Public Class RptMT0709A_Out
 
         ' With an empty table the first call already ends the data, so only headers and zero
         ' totals can print.
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             eArgs.EOF = True
             Exit Sub
         End If
@@ -351,14 +351,14 @@ Public Class RptMT0709A_Out
 
 
     ''' <summary>
-    ''' Runs before DataInitialize, which reads mintDitailMax for the progress bar.
+    ''' Runs before DataInitialize, which reads mintDetailMax for the progress bar.
     ''' </summary>
     Public Sub New()
         MyBase.New()
 
         ' The row count is fixed here. FetchData reads gDBTableM by index up to this count, so the
         ' table must not shrink before the report finishes.
-        mintDitailMax = gDBTableM.Rows.Count
+        mintDetailMax = gDBTableM.Rows.Count
 
         'GroupHeader と GroupFooter の変数を Nothing に初期化します。
         PageHeader = Nothing
@@ -642,7 +642,7 @@ Public Class RptMT0709A_Out
         Dim strSortKey As String = " POSY "
 
         'タイトル数分指定
-        Call subdtbTilet_New_Set(dtbTitle)
+        Call subdtbTitle_New_Set(dtbTitle)
         'タイトルテーブル作成
         intMax = -1
         Call Sub検索条件格納(dtbTitle, intMax)
@@ -766,7 +766,7 @@ Public Class RptMT0709A_Out
     ''' Gives an empty table the five columns used for condition rows. Calling it again on the same
     ''' table would fail, because the columns would already exist.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
 
         dtbtitle.Clear()
         dtbtitle.Columns.Add("NAME", GetType(System.String))        '項目名
