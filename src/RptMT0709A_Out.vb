@@ -159,8 +159,6 @@ Public Class RptMT0709A_Out
     Private Sub RptMT0709A_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
 
         Dim dtrwTable As DataRow
-        Dim blnIsRows As Boolean
-        Dim intCnt As Integer = 0 'カウント
 
         ' With an empty table the first call already ends the data, so only headers and zero
         ' totals can print.
@@ -229,8 +227,7 @@ Public Class RptMT0709A_Out
                     .mlngCD = CType(dtrwTable!JAN, Long)
 
                 End With
-                blnIsRows = gobjSyohn.fnc商品_get()
-                If blnIsRows = True Then
+                If .fnc商品_get() = True Then
                     Fields("SYOHNNM").Value = .mudtSYOHN(0).mstrNM
                 Else
                     'Errチェック
